@@ -7,6 +7,7 @@ Partial Class Form1
     Friend WithEvents ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox7, ComboBox8, ComboBox12, ComboBox14 As New ComboBox
     Friend WithEvents CheckBox1, CheckBox2 As New CheckBox
     Friend WithEvents TextBox1, TextBox2 As New TextBox
+    Friend WithEvents Button1, Button2 As New Button
 
     Private Sub InitializeComponent()
         DGV.SetBounds(0, 0, 1000, 380)
@@ -29,8 +30,10 @@ Partial Class Form1
         ComboBox7.Items.AddRange({"OFF", "ON"})
         TextBox1.MaxLength = 8
         TextBox2.MaxLength = 8
+        Button1.Text = "Read"
+        Button2.Text = "Write"
         Dim i = 0
-        For Each c As Control In {ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox7, ComboBox8, ComboBox12, ComboBox14, CheckBox1, CheckBox2, TextBox1, TextBox2}
+        For Each c As Control In {ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox7, ComboBox8, ComboBox12, ComboBox14, CheckBox1, CheckBox2, TextBox1, TextBox2, Button1, Button2}
             c.SetBounds(12 + (i Mod 8) * 124, 392 + (i \ 8) * 32, 118, 24)
             Controls.Add(c)
             i += 1

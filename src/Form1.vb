@@ -13,4 +13,14 @@ Public Class Form1
         RXFQMin = {136, 400}(ComboBox1.SelectedIndex)
         RXFQMax = {174, 480}(ComboBox1.SelectedIndex)
     End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Radio.Read()
+        ReadToLoad()
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        WRITEMIMA()
+        Radio.Write()
+    End Sub
 End Class

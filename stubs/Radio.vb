@@ -5,8 +5,7 @@ Module Radio
 
     ' Fills ReadData from the radio. A radio with no file yet reads as erased: every byte FF.
     Public Sub Read()
-        Dim b() As Byte = Enumerable.Repeat(CByte(&HFF), ReadData.Length).ToArray()
-        If IO.File.Exists(RadioFile) Then b = IO.File.ReadAllBytes(RadioFile)
+        Dim b() As Byte = If(IO.File.Exists(RadioFile), IO.File.ReadAllBytes(RadioFile), Enumerable.Repeat(CByte(&HFF), ReadData.Length).ToArray())
         Buffer.BlockCopy(b, 0, ReadData, 0, ReadData.Length)
     End Sub
 

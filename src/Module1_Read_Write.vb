@@ -50,11 +50,11 @@ Module Module1_Read_Write
                 If ch = "FFFFFFFF" Or ch = "00000000" Then
                     Form1.DGV.Item(1, i).Value = Nothing
                 Else
-                    Form1.ComboBox14.Items.Add(i + 1)
                     Try
                         ' CInt throws if any nibble is A to F. The slot's frequency bytes are then
                         ' set to FF, so the slot counts as empty, and its flags are skipped.
                         Form1.DGV.Item(1, i).Value = Format(CInt(ch) / 100000, "000.00000")
+                        Form1.ComboBox14.Items.Add(i + 1)
                     Catch
                         Form1.DGV.Item(1, i).Value = ""
                         ReadData(i + 1 + 4, 4) = &HFF

@@ -73,9 +73,9 @@ Public Class Form1Tests
         ' A nibble A to F: blank, and the slot's frequency bytes erased.
         Assert.Equal("", Form1.DGV.Item(1, 1).Value)
         Assert.Equal(New Byte() {&HFF, &HFF, &HFF, &HFF}, {ReadData(6, 4), ReadData(6, 5), ReadData(6, 6), ReadData(6, 7)})
-        ' FF FF FF FF: an empty slot, left out of ComboBox14.
+        ' FF FF FF FF: an empty slot. Neither it nor the erased one is in ComboBox14.
         Assert.Null(Form1.DGV.Item(1, 2).Value)
-        Assert.Equal(New Object() {"OFF", 1, 2, 4}, Form1.ComboBox14.Items.Cast(Of Object))
+        Assert.Equal(New Object() {"OFF", 1, 4}, Form1.ComboBox14.Items.Cast(Of Object))
         ' 900 MHz fits no band: the last one stays selected.
         Assert.Equal("900.00000", Form1.DGV.Item(1, 3).Value)
         Assert.Equal(Com1Max - 1, Form1.ComboBox1.SelectedIndex)

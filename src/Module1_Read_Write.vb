@@ -14,7 +14,6 @@ Module Module1_Read_Write
         Dim i As Integer
         Dim ch As String
         Dim mrx As String
-        Dim mtx As String
         Dim zz As Single
         Form1.ComboBox14.Items.Clear()
         Form1.ComboBox14.Items.Add("OFF")

@@ -14,7 +14,7 @@ Module Module1_Read_Write
         Dim i As Integer
         Dim ch As String
         Dim mrx As String
-        Dim zz As Single
+        Dim mhz As Single
         Form1.ComboBox14.Items.Clear()
         Form1.ComboBox14.Items.Add("OFF")
         ReadBeginL = True
@@ -30,8 +30,8 @@ Module Module1_Read_Write
                 Else
 
                     Form1.ComboBox14.Items.Add(i + 1)
-                    zz = Val(ch) / 100000
-                    If RXFQMin < zz And zz < RXFQMax Then
+                    mhz = Val(ch) / 100000
+                    If RXFQMin < mhz And mhz < RXFQMax Then
                     Else
                         ' This steps ComboBox1 until the range check passes. If no entry passes,
                         ' the last index, Com1Max - 1, stays selected.

@@ -1,7 +1,7 @@
 Public Class Form1
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         DGV.Rows.Add(16)
-        For i = 0 To 15
+        For i = 0 To DGV.Rows.Count - 1
             DGV.Item(0, i).Value = i + 1
         Next
         Com1Max = ComboBox1.Items.Count
